@@ -1,0 +1,6 @@
+' Stand-in for Telerik's RadScriptManager: a plain ASP.NET ScriptManager.
+Namespace Telerik.Web.UI
+    Public Class RadScriptManager
+        Inherits System.Web.UI.ScriptManager
+    End Class
+End Namespace
