@@ -7,4 +7,8 @@ Partial Public Class loggedoutpopup
         BrandingLabel2.Text = brandingName
         BrandingLabel3.Text = brandingName
     End Sub
+
+    Protected Sub LoginButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LoginButton.Click
+        ScriptManager.RegisterStartupScript(Me, Me.GetType(), "LogBackIn", "LogBackIn();", True)
+    End Sub
 End Class

@@ -29,4 +29,18 @@ Public Class LoggedOutPopupTests
             Assert.Contains("HttpRequestValidationException", reader.ReadToEnd())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub LogBackInPostBackRunsLogBackInScript()
+        Dim html As String = Client.DownloadString(PageUrl)
+        Dim runsLogBackIn As New Regex("<script[^>]*>\s*(//<!\[CDATA\[\s*)?LogBackIn\(\);")
+        Assert.DoesNotMatch(runsLogBackIn, html)
+        ' Posted as the link's __doPostBack does, with the page's own (encrypted) view state.
+        Dim form As New Specialized.NameValueCollection From {{"__EVENTTARGET", "LoginButton"}, {"__EVENTARGUMENT", ""}}
+        For Each field In {"__VIEWSTATE", "__EVENTVALIDATION"}
+            form(field) = Regex.Match(html, "id=""" & field & """ value=""([^""]*)""").Groups(1).Value
+        Next
+        Dim answer As String = Text.Encoding.UTF8.GetString(Client.UploadValues(PageUrl, form))
+        Assert.Matches(runsLogBackIn, answer)
+    End Sub
 End Class
